@@ -1,0 +1,25 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Module Helpers
+    ' A fresh ini holding only the given lines, and no log.
+    Sub Fresh(ParamArray my_Lines As String())
+        Init_Data()
+        File.Delete(DAT_LOG)
+        File.WriteAllLines(DAT_Config, my_Lines)
+    End Sub
+
+    ' Form_LED as My.Application's OnCreateMainForm takes it: the default instance of My.Forms.
+    Function StartLED() As Form_LED
+        Dim f As Form_LED = Global.Free_HDD_Led.My.MyProject.Forms.Form_LED
+        f.Show()
+        Return f
+    End Function
+
+    Sub Pump(ByVal my_ms As Integer)
+        Dim t = Now.AddMilliseconds(my_ms)
+        Do While Now < t
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Loop
+    End Sub
+End Module

@@ -355,7 +355,7 @@ Public Class Form_LED
     ''' position.
     ''' </summary>
     Private Sub HDDLED_MouseClick(sender As Object, e As MouseEventArgs) _
-                                  Handles HDDLED.Click
+                                  Handles HDDLED.MouseClick
         ' display / hide form
         If (e.Button = Windows.Forms.MouseButtons.Left) Then
             If FRM_Visible = True Then

@@ -23,3 +23,13 @@ Module Helpers
         Loop
     End Sub
 End Module
+
+Module Reflect
+    ' A private field or the value of a private property of the object.
+    Function Priv(ByVal my_Obj As Object, ByVal my_Name As String) As Object
+        Dim fl = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
+        Dim fi = my_Obj.GetType().GetField(my_Name, fl)
+        If fi IsNot Nothing Then Return fi.GetValue(my_Obj)
+        Return my_Obj.GetType().GetProperty(my_Name, fl).GetValue(my_Obj)
+    End Function
+End Module

@@ -10,7 +10,7 @@ Public MustInherit Class UI
     Protected Files As New Dictionary(Of String, String)
     Private WithEvents Closer As New Timer With {.Interval = 100, .Enabled = True}
     Private Server As Net.HttpListener
-    Private Mounted As String
+    Protected Mounted As String
 
     Private Sub Closer_Tick(sender As Object, e As EventArgs) Handles Closer.Tick
         For Each fm In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "MessageBoxForm").ToList

@@ -90,7 +90,7 @@ Public Class StripTests
         Assert.Equal("250", Config_Read("freeDiskSpace"))
         f.ToolStripMenuItem_Rescan.PerformClick()
         ' the image: 284 MB in all, above the threshold, and about 100 MB free, below it; "/" has more
-        Assert.Matches("^/T only \d+ MB availables\r\n$", f.HDDLED.BalloonTipText)
+        Assert.Matches("^" & Left(Mounted, 2).ToUpper & " only \d+ MB availables\r\n$", f.HDDLED.BalloonTipText)
     End Sub
 
     <Fact>

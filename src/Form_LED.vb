@@ -44,7 +44,7 @@ Public Class Form_LED
     Private HDD_ToolTip As New System.Windows.Forms.ToolTip
     ''' <summary>
     ''' Latch for the hover tooltip. While True, the tooltip text is rebuilt only when the mouse
-    ''' reaches a control whose Tag differs from HDD_ToolTip_Object.
+    ''' reaches a control other than HDD_ToolTip_Object.
     ''' </summary>
     Private HDD_ToolTip_Show As Boolean = False
     Private HDD_ToolTip_Object As Object
@@ -291,15 +291,15 @@ Public Class Form_LED
                 Next
             End If
 
-            ' Any exception, such as a counter whose drive has vanished, calls initDrives. That
-            ' call rebuilds only if the drive count changed.
+            ' Any exception calls initDrives. A failing drive counter, such as one whose drive has
+            ' been replaced, forces the rebuild even if the drive count is the same.
             Application.DoEvents()
 
 
         Catch ex As Exception
             ' in case something goes wrong, 
             ' rescan drives...
-            Call initDrives()
+            Call initDrives(Not (PRV_PCounter(0).pCounterR Is Nothing))
         Finally
             Timer_LED.Enabled = True
         End Try
@@ -382,8 +382,8 @@ Public Class Form_LED
             ' HDD_ToolTip_Object is checked only while the latch is set, so it is never
             ' dereferenced while still Nothing.
             If HDD_ToolTip_Show = True Then
-                ' check if we did not move the mouse from one drive to another during the same move
-                If HDD_ToolTip_Object.tag <> sender.tag Then
+                ' check if we did not move the mouse from one control to another during the same move
+                If HDD_ToolTip_Object IsNot sender Then
                     HDD_ToolTip_Show = False
                 End If
             End If

@@ -24,14 +24,18 @@ Public Class StripTests
         Pump(300)
     End Sub
 
-    <Fact>
-    Sub ActivityLEDs_FollowReadsAndWrites()
-        ' Mono has no LogicalDisk counters: register the category in this process, as Windows has it.
+    ' Mono has no LogicalDisk counters: register the category in this process, as Windows has it.
+    Private Sub RegisterCounters()
         If Not PerformanceCounterCategory.Exists("LogicalDisk") Then
             PerformanceCounterCategory.Create("LogicalDisk", "", PerformanceCounterCategoryType.MultiInstance, New CounterCreationDataCollection From {
                 New CounterCreationData("Disk Read Bytes/sec", "", PerformanceCounterType.NumberOfItems64),
                 New CounterCreationData("Disk Write Bytes/sec", "", PerformanceCounterType.NumberOfItems64)})
         End If
+    End Sub
+
+    <Fact>
+    Sub ActivityLEDs_FollowReadsAndWrites()
+        RegisterCounters()
         Fresh()
         Dim f = StartLED()
         Dim icons = CType(Priv(f, "HDD_Icons"), Icon()), bitmaps = CType(Priv(f, "HDD_IconsBMP"), Bitmap())
@@ -49,10 +53,18 @@ Public Class StripTests
 
     <Fact>
     Sub Drives_RescanRebuildsAndTimerFollowsMounts()
+        RegisterCounters()
         Fresh()
         Dim f = StartLED()
         Dim first = Column(f), count = f.Controls.OfType(Of PictureBox).Count
         f.ToolStripMenuItem_Rescan.PerformClick()
+        Assert.True(first.IsDisposed)
+        Assert.NotNull(Column(f))
+        ' a drive's counter that fails (its drive replaced, same drive count) rebuilds the columns
+        Pump(300)
+        first = Column(f)
+        CType(Priv(f, "PRV_PCounter"), Array).GetValue(0).pCounterR.Dispose()
+        Pump(300)
         Assert.True(first.IsDisposed)
         Assert.NotNull(Column(f))
         f.Timer_Rescan.Interval = 500
@@ -69,6 +81,8 @@ Public Class StripTests
     Sub Tooltip_ShowsTheDrivesLabelFormatSizeAndFreeSpace()
         Fresh()
         Dim f = StartLED()
+        ' first the drive's letter, then its LED picture
+        Raise(f.Controls("Label_HDD_0"), "OnMouseMove", MouseArgs(MouseButtons.None))
         Raise(Column(f), "OnMouseMove", MouseArgs(MouseButtons.None))
         Dim d As New DriveInfo(CStr(Column(f).Tag))
         Assert.Equal("[" & d.VolumeLabel & "] [" & d.DriveFormat & "] [Size: " & FormatNumber(d.TotalSize / 1024 ^ 3, 0) &

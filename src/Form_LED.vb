@@ -561,6 +561,8 @@ Public Class Form_LED
                             RemoveHandler ilrp.pLabelLine.MouseUp, AddressOf Form_LED_MouseUp
                             ilrp.pLabelLine.Dispose()
                             ilrp.pLabelLine = Nothing
+                            ilrp.pCounterR.Dispose()
+                            ilrp.pCounterW.Dispose()
 
                         Next
                     End If
@@ -591,6 +593,7 @@ Public Class Form_LED
                         tmpPCount.InstanceName = Strings.Left(Driveinfo.Name, 2)
 
                         Dim TMPval As Long = tmpPCount.RawValue
+                        tmpPCount.Dispose()
 
                         ' adding new drive in processing
 

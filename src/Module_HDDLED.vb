@@ -102,12 +102,12 @@ Module Module_HDDLED
             bufferSTR = ""
             b = False
 
-            ' b marks the key as handled. When the file exists, setting it up front drops every
-            ' matching line and appends nothing, so the key disappears.
+            ' b marks the key as handled. Setting it up front drops every matching line and
+            ' appends nothing, so the key disappears.
             If my_RemoveKey = True Then b = True
 
             If System.IO.File.Exists(my_ConfigFile) = False Then
-                bufferSTR = String.Concat(my_Key, "=", my_Value, vbCrLf)
+                If b = False Then bufferSTR = String.Concat(my_Key, "=", my_Value, vbCrLf)
             Else
                 my_Reader = New System.IO.StreamReader(my_ConfigFile, False)
                 Do While my_Reader.EndOfStream = False
@@ -203,7 +203,9 @@ Module Module_HDDLED
         Try
             ' Opens my_Tree under the given root for writing and removes the value; a missing
             ' subkey or value also ends in the Catch branch and its message box.
-            my_Registry.OpenSubKey(my_Tree, True).DeleteValue(my_Key)
+            Using my_SubKey As Microsoft.Win32.RegistryKey = my_Registry.OpenSubKey(my_Tree, True)
+                my_SubKey.DeleteValue(my_Key)
+            End Using
             Return True
         Catch ex As Exception
             MessageBox.Show("Fatal error: cannot delete registry key. Probably your user does not have administrator rights." + vbCrLf + vbCrLf + "Error details:" + vbCrLf + ex.Message, PRG_Name, MessageBoxButtons.OK, MessageBoxIcon.Error)

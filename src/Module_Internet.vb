@@ -198,29 +198,37 @@ Module Module_Internet
 
                 my_FILEBYTE = my_BYTEBUFF
 
-                'Read 5 KB chunks
-                While Not my_FILEBYTE.Length = 0
-                    my_FILEBYTE = myBinaryReader.ReadBytes(5000)
-                    If my_FILEBYTE.Length = 0 Then Exit While
+                Try
+                    'Read 5 KB chunks
+                    While Not my_FILEBYTE.Length = 0
+                        my_FILEBYTE = myBinaryReader.ReadBytes(5000)
+                        If my_FILEBYTE.Length = 0 Then Exit While
 
-                    'ProgressBar
-                    If Not my_ProgressBar Is Nothing Then
-                        Try
-                            my_PROGRESS += my_FILEBYTE.Length
-                            my_PERC = Math.Floor((my_PROGRESS * 100) / my_FILESIZE)
-                            If my_PERC > 100 Then my_PERC = 100
-                            my_ProgressBar.Value = CInt(my_PERC)
-                        Catch ex As Exception
-                            my_ProgressBar.Value = 100
-                        End Try
-                    End If
+                        'ProgressBar
+                        If Not my_ProgressBar Is Nothing Then
+                            Try
+                                my_PROGRESS += my_FILEBYTE.Length
+                                my_PERC = Math.Floor((my_PROGRESS * 100) / my_FILESIZE)
+                                If my_PERC > 100 Then my_PERC = 100
+                                my_ProgressBar.Value = CInt(my_PERC)
+                            Catch ex As Exception
+                                my_ProgressBar.Value = 100
+                            End Try
+                        End If
 
-                    'Write
-                    mySaveFileStream.Write(my_FILEBYTE)
+                        'Write
+                        mySaveFileStream.Write(my_FILEBYTE)
 
-                    'Refresh
-                    Application.DoEvents()
-                End While
+                        'Refresh
+                        Application.DoEvents()
+                    End While
+                Catch ex As Exception
+                    'Close and remove the partial file, then report the error below
+                    myMemoryStream.Close()
+                    mySaveFileStream.Close()
+                    File.Delete(my_SavePATH)
+                    Throw
+                End Try
 
                 If Not my_ProgressBar Is Nothing Then
                     my_ProgressBar.Value = 100
@@ -514,6 +522,9 @@ Module Module_Internet
                     'Error in update file - do not block the program
                     Return True
                 End If
+            Else
+                'Empty reply - do not block the program
+                Return True
             End If
 
             'Save the md5 value for the current version

@@ -279,15 +279,15 @@ Public Class Form_LED
 
             ' check form IDE
             If (FRM_Visible = True) Then
-                ' ilrp is a copy of each structure, but pImage refers to the shared PictureBox, so
-                ' setting its Image changes the visible control. An empty leftover element has
-                ' Nothing counters, throws here, and reaches the catch below.
-                For Each ilrp In PRV_PCounter
+                ' tmp_Counter is a copy of each structure, but pImage refers to the shared
+                ' PictureBox, so setting its Image changes the visible control. An empty leftover
+                ' element has Nothing counters, throws here, and reaches the catch below.
+                For Each tmp_Counter In PRV_PCounter
                     i = 1
                     ' check LED for read/write
-                    If (ilrp.pCounterR.NextValue() <> 0) Then i = i + 2
-                    If (ilrp.pCounterW.NextValue() <> 0) Then i = i + 4
-                    ilrp.pImage.Image = HDD_IconsBMP(i)
+                    If (tmp_Counter.pCounterR.NextValue() <> 0) Then i = i + 2
+                    If (tmp_Counter.pCounterW.NextValue() <> 0) Then i = i + 4
+                    tmp_Counter.pImage.Image = HDD_IconsBMP(i)
                 Next
             End If
 
@@ -546,23 +546,23 @@ Public Class Form_LED
                 ' always goes ahead.
                 If Not (PRV_PCounter Is Nothing) Then
                     If PRV_PCounter.Length > 0 Then
-                        For Each ilrp In PRV_PCounter
-                            RemoveHandler ilrp.pLabelHDD.MouseDown, AddressOf Form_LED_MouseDown
-                            RemoveHandler ilrp.pLabelHDD.MouseUp, AddressOf Form_LED_MouseUp
-                            RemoveHandler ilrp.pLabelHDD.MouseMove, AddressOf Form_LED_MouseMove
-                            ilrp.pLabelHDD.Dispose()
-                            ilrp.pLabelHDD = Nothing
-                            RemoveHandler ilrp.pImage.MouseDown, AddressOf Form_LED_MouseDown
-                            RemoveHandler ilrp.pImage.MouseUp, AddressOf Form_LED_MouseUp
-                            RemoveHandler ilrp.pImage.MouseMove, AddressOf Form_LED_MouseMove
-                            ilrp.pImage.Dispose()
-                            ilrp.pImage = Nothing
-                            RemoveHandler ilrp.pLabelLine.MouseDown, AddressOf Form_LED_MouseDown
-                            RemoveHandler ilrp.pLabelLine.MouseUp, AddressOf Form_LED_MouseUp
-                            ilrp.pLabelLine.Dispose()
-                            ilrp.pLabelLine = Nothing
-                            ilrp.pCounterR.Dispose()
-                            ilrp.pCounterW.Dispose()
+                        For Each tmp_Counter In PRV_PCounter
+                            RemoveHandler tmp_Counter.pLabelHDD.MouseDown, AddressOf Form_LED_MouseDown
+                            RemoveHandler tmp_Counter.pLabelHDD.MouseUp, AddressOf Form_LED_MouseUp
+                            RemoveHandler tmp_Counter.pLabelHDD.MouseMove, AddressOf Form_LED_MouseMove
+                            tmp_Counter.pLabelHDD.Dispose()
+                            tmp_Counter.pLabelHDD = Nothing
+                            RemoveHandler tmp_Counter.pImage.MouseDown, AddressOf Form_LED_MouseDown
+                            RemoveHandler tmp_Counter.pImage.MouseUp, AddressOf Form_LED_MouseUp
+                            RemoveHandler tmp_Counter.pImage.MouseMove, AddressOf Form_LED_MouseMove
+                            tmp_Counter.pImage.Dispose()
+                            tmp_Counter.pImage = Nothing
+                            RemoveHandler tmp_Counter.pLabelLine.MouseDown, AddressOf Form_LED_MouseDown
+                            RemoveHandler tmp_Counter.pLabelLine.MouseUp, AddressOf Form_LED_MouseUp
+                            tmp_Counter.pLabelLine.Dispose()
+                            tmp_Counter.pLabelLine = Nothing
+                            tmp_Counter.pCounterR.Dispose()
+                            tmp_Counter.pCounterW.Dispose()
 
                         Next
                     End If

@@ -78,7 +78,7 @@ Module Module_Internet
         End Try
     End Function
 
-    Private Function WEB_SetProxy(ByRef my_WebClient As WebRequest) As Boolean
+    Private Function WEB_SetProxy(ByRef my_WebRequest As WebRequest) As Boolean
 
         Try
 
@@ -92,7 +92,7 @@ Module Module_Internet
             End Try
 
             WEB_Proxy.Credentials = New System.Net.NetworkCredential(WEB_Proxy_Config.ProxyUser, WEB_Proxy_Config.ProxyPassword)
-            my_WebClient.Proxy = WEB_Proxy
+            my_WebRequest.Proxy = WEB_Proxy
             Application.DoEvents()
             Return True
 
@@ -188,8 +188,8 @@ Module Module_Internet
                 'Refresh
                 Application.DoEvents()
 
-                Dim myMemoryStream As Stream = myResp.GetResponseStream()
-                Dim myBinaryReader As New BinaryReader(myMemoryStream)
+                Dim myResponseStream As Stream = myResp.GetResponseStream()
+                Dim myBinaryReader As New BinaryReader(myResponseStream)
 
                 'Refresh
                 Application.DoEvents()
@@ -224,7 +224,7 @@ Module Module_Internet
                     End While
                 Catch ex As Exception
                     'Close and remove the partial file, then report the error below
-                    myMemoryStream.Close()
+                    myResponseStream.Close()
                     mySaveFileStream.Close()
                     File.Delete(my_SavePATH)
                     Throw
@@ -236,7 +236,7 @@ Module Module_Internet
                 End If
 
                 'Close
-                myMemoryStream.Close()
+                myResponseStream.Close()
                 mySaveFileStream.Close()
 
                 If Not my_ProgressBar Is Nothing Then my_ProgressBar.Visible = False
@@ -377,7 +377,7 @@ Module Module_Internet
 
             Dim VEROUT As String = ""
             Dim URLOUT As String = ""
-            Dim urlKEY2 As String = ""
+            Dim ZIPOUT As String = ""
 
             If Not my_NotifyIcon Is Nothing Then
                 'Display the balloon tip
@@ -420,9 +420,9 @@ Module Module_Internet
 
                 If InStr(VERCK, PRG_KEY_ZIPURL) > 0 Then
 
-                    urlKEY2 = Mid(VERCK, InStr(VERCK, PRG_KEY_ZIPURL) + PRG_KEY_ZIPURL.Length)
-                    urlKEY2 = Left(urlKEY2, InStr(urlKEY2, "#") - 1)
-                    WEB_ZIP_URL = urlKEY2
+                    ZIPOUT = Mid(VERCK, InStr(VERCK, PRG_KEY_ZIPURL) + PRG_KEY_ZIPURL.Length)
+                    ZIPOUT = Left(ZIPOUT, InStr(ZIPOUT, "#") - 1)
+                    WEB_ZIP_URL = ZIPOUT
 
                 End If
 

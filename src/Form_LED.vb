@@ -454,14 +454,11 @@ Public Class Form_LED
                                ByVal e As System.EventArgs) _
                                Handles Timer_POS.Tick
         ' move window to cursor position
-        Dim tmpX, tmpY, tmpMovedX, tmpMovedY As Integer
+        Dim tmpX, tmpY As Integer
 
         ' get form location
         tmpX = Me.Location.X
         tmpY = Me.Location.Y
-
-        tmpMovedX = 0
-        tmpMovedY = 0
 
         ' move 10,8 px from left corner
         tmpX = Cursor.Position.X - 10

@@ -113,8 +113,6 @@ Module Module_Internet
             Dim my_FILEBYTE() As Byte = Nothing
             Dim my_BYTEBUFF() As Byte = New Byte() {0}
 
-            Dim myrnd As New Random()
-
             Application.DoEvents()
             WEB_Error_404 = False
 
@@ -149,7 +147,7 @@ Module Module_Internet
                         myReq = Nothing
 
                         'Create the request to a file and get the reply
-                        myReq = System.Net.WebRequest.Create(CStr(my_URL))
+                        myReq = System.Net.WebRequest.Create(my_URL)
 
                         If my_StandardTimeout Then
                             myReq.Timeout = 5000
@@ -181,7 +179,7 @@ Module Module_Internet
 
                 End While
 
-                Dim my_FILESIZE As Long = CType(myResp.ContentLength, Long)
+                Dim my_FILESIZE As Long = myResp.ContentLength
                 Dim my_PROGRESS As Long = 0
                 Dim my_PERC As Double = 0
 
@@ -291,7 +289,6 @@ Module Module_Internet
         Try
 
             Dim my_FILESTR As String = Nothing
-            Dim myrnd As New Random()
             Dim myWC As New WebClient()
 
             '*************************************************************************************
@@ -409,7 +406,7 @@ Module Module_Internet
 
             'Check if the server replied with version data - no corrupt / wrong data file
             If VERCK <> "" Then
-                If InStr(VERCK, "#fsp.url:") > 0 Then
+                If InStr(VERCK, PRG_KEY_SITEURL) > 0 Then
 
                     'Read website and update website address
                     URLOUT = Mid(VERCK, InStr(VERCK, PRG_KEY_SITEURL) + PRG_KEY_SITEURL.Length)
